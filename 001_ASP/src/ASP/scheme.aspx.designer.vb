@@ -10,6 +10,7 @@ Namespace ASP
 <Global.System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class editor_phone_params_scheme_aspx
     Inherits Global.editor_phone_params_scheme
+    Implements Global.System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
 
@@ -1029,7 +1030,6 @@ Public Class editor_phone_params_scheme_aspx
         MyBase.FrameworkInitialize()
         Me.__BuildControlTree(Me)
         Me.AddWrappedFileDependencies(__fileDependencies)
-        Me.ValidateRequestMode = ValidateRequestMode.Disabled
     End Sub
 
     <DebuggerNonUserCode()>

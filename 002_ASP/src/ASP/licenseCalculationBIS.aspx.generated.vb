@@ -8,6 +8,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class editor_licensing_licensecalculationbis_aspx
         Inherits Global.editor_licensing_licenseCalculationBIS
+        Implements Global.System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Shared by all instances, so the dependency list below is built only by the first
@@ -184,9 +185,6 @@ Namespace ASP
             __BuildControlTree(Me)
             ' The page is recompiled when any of the four listed files changes.
             AddWrappedFileDependencies(__fileDependencies)
-            ' Request validation is switched off for this page, so posted control values are not
-            ' screened by ASP.NET.
-            ValidateRequestMode = ValidateRequestMode.Disabled
         End Sub
 
         <DebuggerNonUserCode()>
