@@ -312,6 +312,7 @@ Partial Public Class editor_phone_params_scheme
         cbox_priorPoll.Checked = gScheme.priorPoll
         HelpersObnorelPublic.Controls.SetSelectedItem(Me.dd_pollIndex, gScheme.pollIndex)
         HelpersObnorelPublic.Controls.SetSelectedItem(Me.dd_brandId, gScheme.brandId)
+        HelpersObnorelPublic.Controls.SetSelectedItem(Me.dd_fetchUrlSequence, gScheme.fetchUrlSequence)
         cbox_ACSActive.Checked = gScheme.ACSActive
         tbox_ACSServer.Text = gScheme.ACSServer
         tbox_maxLicences.Text = IIf(gScheme.maxLicences > 0, gScheme.maxLicences, "")
@@ -329,7 +330,7 @@ Partial Public Class editor_phone_params_scheme
         Dim setup_template As String = Request.Form(dd_setupTemplate.UniqueID)
         Dim description As String = Request.Form(tbox_Description.UniqueID)
         Dim phoneId As String = Request.Form(tbox_phoneId.UniqueID)
-        Dim ACSActive As Integer = HelpersObnorelPublic.Controls.GetCheckBoxValue(cbox_ACSActive)
+        Dim active As Integer = HelpersObnorelPublic.Controls.GetCheckBoxValue(cbox_active)
         Dim priorPoll As Integer = HelpersObnorelPublic.Controls.GetCheckBoxValue(cbox_priorPoll)
         Dim pollIndex As AutoprovConsts.Polls = CInt(Request.Form(dd_pollIndex.UniqueID))
         Dim brand_id As Integer = CInt(Request.Form(dd_brandId.UniqueID))
@@ -382,7 +383,7 @@ Partial Public Class editor_phone_params_scheme
 
         If _arrErr.Count = 0 Then
             'save phone (rest of phone params will be saved on schemes)
-            If Not Queries2.Schemes.Save(schemeGUID, description, ACSActive, isBrand, phoneId, disablePoll, pollTimer, priorPoll, pollIndex, brand_id, setup_template, enableACS, serverACS, maxLicences, validUntil, _
+            If Not Queries2.Schemes.Save(schemeGUID, description, active, isBrand, phoneId, disablePoll, pollTimer, priorPoll, pollIndex, brand_id, setup_template, enableACS, serverACS, maxLicences, validUntil, _
                                          forceDisplayName, forceUsername, forceAuthUsername, forcePassword, CType(fetchUrlSequence, AutoprovConsts.fetchUrlSequence), 0, False) Then
                 _arrErr.Add(pt_savedNOK)
 

@@ -69,6 +69,22 @@ Public Class editor_licensing_licenseCalculationBIS
 
     Protected Sub Page_Init(sender As Object, e As EventArgs) Handles Me.Init
         _initPage()
+        If Not IsPostBack Then
+            FillList(cmb_customers, SQL2.SELECT_FROM_TABLE(DBTables.requestCustomers, "GUID, Name", "Name", SQL2.OrderBY.ASC, "", 0))
+            FillList(cmb_schemes, SQL2.SELECT_FROM_TABLE(DB.GetTableName(AutoprovConsts.dbTables.Phones), "GUID, Description", "Description", SQL2.OrderBY.ASC, "", 0))
+        End If
+    End Sub
+
+    ' Each list is led by an empty entry, so that a choice has to be made.
+    Private Shared Sub FillList(list As RadComboBox, rows As System.Data.DataTable)
+        list.Items.Add(New RadComboBoxItem("", ""))
+        For Each row As System.Data.DataRow In rows.Rows
+            list.Items.Add(New RadComboBoxItem(row(1), row(0)))
+        Next
+    End Sub
+
+    Protected Sub btn_get_Click(sender As Object, e As EventArgs) Handles btn_get.Click
+        DoCalculation()
     End Sub
 
     ''' <summary>
@@ -78,14 +94,12 @@ Public Class editor_licensing_licenseCalculationBIS
     Private Sub DoCalculation()
         div_results.Controls.Clear()
         Dim _customerGUID As String = cmb_customers.SelectedItem.Value
-        _customerGUID = "6147583a1be845a5b015058a12f2844c"
         If _customerGUID = "" Then
             Notification.DialogBox.ShowDialogBox("Select a customer first!", False, 5)
             Exit Sub
         End If
 
         Dim _schemeGUID As String = cmb_schemes.SelectedItem.Value
-        _schemeGUID = "973d69c961174d7796d2042fb6ada20c"
         If _schemeGUID = "" Then
             Notification.DialogBox.ShowDialogBox("Select a profile first!", False, 5)
             Exit Sub
@@ -130,6 +144,8 @@ Public Class editor_licensing_licenseCalculationBIS
             Else
                 _calcGuid = _hardcopy.GUID
             End If
+            div_results.Controls.Add(New LiteralControl(String.Format("<div>{0:MM.yyyy}: {1}</div>", _do,
+                If(_hardcopy Is Nothing, "no copy stored", String.Format("copy {0} ({1} bytes)", _hardcopy.GUID, _hardcopy.DataLength)))))
 
             ' As we could not locate a calculated hardcopy in the eventuality does not require processing. 
             If _calcGuid > "" Then
