@@ -4,8 +4,8 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build 001_ASP/src/App.vbproj && dotnet build 002_ASP/src/App.vbproj
 service mariadb start
+pkill -f fastcgi-mono-server4 || true
 mysql -uroot < db/schema.sql
-export MONO_IOMAP=all
 nohup fastcgi-mono-server4 /applications=/:"$PWD/site" /socket=tcp:127.0.0.1:9000 > /tmp/fastcgi-mono.log 2>&1 &
 cat > /etc/nginx/sites-enabled/default <<CONF
 server {
