@@ -1,3 +1,5 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
 Imports HelpersObnorelPublic.Enums
 
 'The jobs of ~/editor/phone_params/scheme.aspx, run through the page on the site.
@@ -6,10 +8,18 @@ Public Class SchemeTests
     Private Const ReadRight As String = "EDITOR_BUILDER_TABLES_PHONE_PARAMS_SCHEME=READ_ONLY"
     Private ReadOnly B As New Browser
 
-    Private Shared Function NewScheme() As String
+    Private Shared Function NewScheme(Optional alternativeTemplate As String = "") As String
         Dim sid As String = Browser.NewGuid()
-        Browser.Site.Sql("INSERT INTO Phones (GUID, phoneId, Description) VALUES (@p0, @p0, @p1)", sid, "Scheme " & sid)
+        Browser.Site.Sql("INSERT INTO Phones (GUID, phoneId, Description, AlternativeSetupTemplate) VALUES (@p0, @p0, @p1, @p2)", sid, "Scheme " & sid, alternativeTemplate)
         Return sid
+    End Function
+
+    Private Shared Function Stored(sid As String, column As String) As String
+        Return Browser.Site.Sql("SELECT " & column & " FROM Phones WHERE GUID=@p0", sid).Single()
+    End Function
+
+    Private Shared Function MaxLicencesInput(body As String) As String
+        Return Regex.Match(body, "<input[^>]*\$tbox_maxLicences""[^>]*>").Value
     End Function
 
     <Fact>
@@ -22,5 +32,75 @@ Public Class SchemeTests
         Dim anonymous As Reply = New Browser().Get(Page & "?sid=" & sid)
         Assert.Equal(302, anonymous.Status)
         Assert.Equal("/editor/builder/error.aspx", anonymous.Location)
+    End Sub
+
+    <Fact>
+    Public Sub AgentWithoutReadRightIsRefused()
+        Browser.Site.License(True, True, True, True)
+        Dim reply As Reply = B.SignIn(Browser.NewAgent(AgentType.EDITOR, "", ""), Page & "?sid=" & NewScheme())
+        Assert.Equal("You are not allowed to see this page!", reply.Body)
+    End Sub
+
+    <Fact>
+    Public Sub StoredSchemeShowsItsStoredValues()
+        Browser.Site.License(True, True, True, True)
+        Dim sid As String = Browser.NewGuid()
+        Browser.Site.Sql("INSERT INTO Phones VALUES (@p0, @p1, @p2, 0, 1, 2, '2.0/7', '', 0, 90, 1, 1, 1, 'acs.test', 25, '2027-03-05', 2, 1, 0, 1, 0)", sid, "P" & sid.Substring(1), "Scheme " & sid)
+        Browser.Site.Sql("INSERT INTO SetupTemplates VALUES (2, '2.0', '7')")
+        Dim setup As String = Path.Combine(Browser.Root, "App_Data", "software", sid & ".exe")
+        Directory.CreateDirectory(Path.GetDirectoryName(setup))
+        File.Copy(GetType(SchemeTests).Assembly.Location, setup)
+        File.SetLastWriteTime(setup, New Date(2026, 1, 2, 3, 4, 0))
+
+        Dim body As String = B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page & "?sid=" & sid).Body
+        Assert.Equal(sid, B.Field("tbox_GUID"))
+        Assert.Equal("P" & sid.Substring(1), B.Field("tbox_phoneId"))
+        Assert.Equal("Scheme " & sid, B.Field("tbox_Description"))
+        Assert.Null(B.Field("cbox_active"))
+        Assert.Equal("on", B.Field("cbox_isBrand"))
+        Assert.Equal("2", B.Field("dd_brandId"))
+        Assert.Contains("arrSetupTemplates.push( [2, '2.0/7'] );", body)
+        Assert.Contains("savedBrandID=2;", body)
+        Assert.Contains("savedSetupTemplate='2.0/7';", body)
+        Assert.Contains(">1.0/0</span>", body)
+        Assert.Contains(">02.01.2026 03:04</span>", body)
+        Assert.Equal("on", B.Field("cbox_disablePoll"))
+        Assert.Equal("90", B.Field("dd_pollTimer"))
+        Assert.Equal("on", B.Field("cbox_priorPoll"))
+        Assert.Equal("1", B.Field("dd_pollIndex"))
+        Assert.DoesNotContain("PollReboot", body)
+        Assert.Equal("25", B.Field("tbox_maxLicences"))
+        Assert.Equal("05.03.2027", B.Field("rDate_validUntil"))
+        Assert.Equal("2", B.Field("dd_fetchUrlSequence"))
+        Assert.Equal("on", B.Field("cbox_ACSActive"))
+        Assert.Equal("acs.test", B.Field("tbox_ACSServer"))
+        Assert.Equal({"on", Nothing, "on", Nothing}, {B.Field("cbox_forceDisplayName"), B.Field("cbox_forceUsername"), B.Field("cbox_forceAuthUsername"), B.Field("cbox_forcePassword")})
+        Assert.Contains(">Poll timer</span>", body)
+    End Sub
+
+    <Fact>
+    Public Sub OpenedSchemeDependsOnItsSetupAndTheAgentType()
+        Browser.Site.License(True, True, True, True)
+        Dim body As String = B.SignIn(Browser.NewAgent(AgentType.RESELLER, ReadRight, ""), Page & "?sid=" & NewScheme("alt.xml")).Body
+        Assert.Contains("<span style='color:red'>ALT.Template</span> ""alt.xml""", body)
+        Assert.DoesNotContain("$dd_setupTemplate""", body)
+        Assert.Contains(">" & " ??? " & "</span>", body)
+        Assert.Equal("", B.Field("tbox_maxLicences"))
+        Assert.Contains("readonly", MaxLicencesInput(body))
+
+        body = B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page & "?sid=" & NewScheme()).Body
+        Assert.Contains("$dd_setupTemplate""", body)
+        Assert.DoesNotContain("readonly", MaxLicencesInput(body))
+    End Sub
+
+    <Fact>
+    Public Sub NewSchemeGetsNewIdsAndTheFirstBrand()
+        Browser.Site.License(True, True, True, True)
+        B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page)
+        Assert.Matches("^[0-9a-f]{32}$", B.Field("tbox_GUID"))
+        Assert.Matches("^[0-9a-f]{32}$", B.Field("tbox_phoneId"))
+        Assert.NotEqual(B.Field("tbox_GUID"), B.Field("tbox_phoneId"))
+        Assert.Equal("on", B.Field("cbox_active"))
+        Assert.Equal("1", B.Field("dd_brandId"))
     End Sub
 End Class

@@ -109,14 +109,14 @@ End Class
 'A browser of the site: keeps the session cookie, reads forms and posts them back.
 Public Class Browser
     Private Shared pHost As Host
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "site"))
     Public Cookie As String = ""
     Public Last As Reply
 
     Public Shared ReadOnly Property Site As Host
         Get
             If pHost Is Nothing Then
-                Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "site"))
-                pHost = CType(ApplicationHost.CreateApplicationHost(GetType(Host), "/", root), Host)
+                pHost = CType(ApplicationHost.CreateApplicationHost(GetType(Host), "/", Root), Host)
                 pHost.Process("/editor/builder/error.aspx", "", Nothing, "") 'starts the application
             End If
             Return pHost
@@ -143,6 +143,13 @@ Public Class Browser
     'signs in through the stand-in and opens the page
     Public Function SignIn(agent As String, page As String) As Reply
         Return [Get]([Get]("/signin.axd?agent=" & agent & "&page=" & HttpUtility.UrlEncode(page)).Location)
+    End Function
+
+    'the value that the last page's form posts for a control of the content (Nothing where it posts none)
+    Public Function Field(id As String) As String
+        Dim value As String = Nothing
+        Form().TryGetValue("ctl00$cph_01$" & id, value)
+        Return value
     End Function
 
     'the fields that the last page's form posts, by name

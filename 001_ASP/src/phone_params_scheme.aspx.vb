@@ -341,7 +341,7 @@ Partial Public Class editor_phone_params_scheme
         Dim fetchUrlSequence As Integer = CInt(Request.Form(dd_fetchUrlSequence.UniqueID))
         Dim pollTimer As Integer = CInt(Request.Form(dd_pollTimer.UniqueID))
         Dim maxLicences As Integer = 0
-        If Not Integer.TryParse(Request.Form(tbox_maxLicences.UniqueID), maxLicences) Then _
+        If Request.Form(tbox_maxLicences.UniqueID) <> "" AndAlso Not Integer.TryParse(Request.Form(tbox_maxLicences.UniqueID), maxLicences) Then _
            _arrErr.Add(pa_invalidmMaxLicences)
         maxLicences = Math.Max(0, maxLicences)
         Dim disablePoll As Integer = 0
