@@ -103,4 +103,75 @@ Public Class SchemeTests
         Assert.Equal("on", B.Field("cbox_active"))
         Assert.Equal("1", B.Field("dd_brandId"))
     End Sub
+
+    <Fact>
+    Public Sub SavedSchemeIsStoredAndOpensAgain()
+        Browser.Site.License(True, True, True, True)
+        Dim agent As String = Browser.NewAgent(AgentType.RESELLER, ReadRight, "")
+        B.SignIn(agent, Page)
+        Dim sid As String = B.Field("tbox_GUID")
+        Dim reply As Reply = B.Post(Page, New Dictionary(Of String, String) From {
+            {"tbox_Description", "Saved " & sid}, {"cbox_active", Nothing}, {"dd_brandId", "2"}, {"dd_setupTemplate", "2.0/7"},
+            {"cbox_disablePoll", Nothing}, {"dd_pollTimer", "120"}, {"cbox_priorPoll", "on"}, {"dd_pollIndex", "1"}, {"rDate_validUntil", "07.08.2027"},
+            {"dd_fetchUrlSequence", "1"}, {"cbox_ACSActive", "on"}, {"tbox_ACSServer", "acs.saved"}, {"cbox_forcePassword", "on"},
+            {"btn_save.x", "1"}, {"btn_save.y", "1"}})
+        Assert.Contains("The scheme has been saved.", reply.Body)
+        Assert.Equal("1", B.Form()("ctl00$hid_update"))
+        Assert.Equal("False", Stored(sid, "active"))
+        Assert.Equal("True", Stored(sid, "disablePoll"))
+        Assert.Contains(sid, Browser.Site.Sql("SELECT Schemes FROM Agents WHERE GUID=@p0", agent).Single())
+
+        B.SignIn(agent, Page & "?sid=" & sid)
+        Assert.Equal("Saved " & sid, B.Field("tbox_Description"))
+        Assert.Null(B.Field("cbox_active"))
+        Assert.Equal("2", B.Field("dd_brandId"))
+        Assert.Contains("savedSetupTemplate='2.0/7';", B.Last.Body)
+        Assert.Null(B.Field("cbox_disablePoll"))
+        Assert.Equal("120", B.Field("dd_pollTimer"))
+        Assert.Equal("on", B.Field("cbox_priorPoll"))
+        Assert.Equal("1", B.Field("dd_pollIndex"))
+        Assert.Equal("", B.Field("tbox_maxLicences"))
+        Assert.Equal("07.08.2027", B.Field("rDate_validUntil"))
+        Assert.Equal("1", B.Field("dd_fetchUrlSequence"))
+        Assert.Equal("on", B.Field("cbox_ACSActive"))
+        Assert.Equal("acs.saved", B.Field("tbox_ACSServer"))
+        Assert.Equal({Nothing, Nothing, Nothing, "on"}, {B.Field("cbox_forceDisplayName"), B.Field("cbox_forceUsername"), B.Field("cbox_forceAuthUsername"), B.Field("cbox_forcePassword")})
+    End Sub
+
+    <Fact>
+    Public Sub InvalidSchemeShowsAllItsMessagesAndIsNotStored()
+        Browser.Site.License(True, True, True, True)
+        Dim other As String = NewScheme()
+        B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page)
+        Dim sid As String = B.Field("tbox_GUID")
+        Dim body As String = B.Post(Page, New Dictionary(Of String, String) From {
+            {"tbox_GUID", ""}, {"tbox_phoneId", ""}, {"tbox_Description", ""}, {"tbox_maxLicences", "x"}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body
+        Assert.Contains("The scheme GUID must not be empty!<br>The phone ID must not be empty!<br>The description must not be empty!", body)
+        Assert.Contains("Max. licences must be a number!", body)
+
+        B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page)
+        body = B.Post(Page, New Dictionary(Of String, String) From {
+            {"tbox_phoneId", other}, {"tbox_Description", "Scheme " & other}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body
+        Assert.Contains("Another scheme already has this phone ID!<br>Another scheme already has this description!", body)
+        Assert.DoesNotContain("The scheme has been saved.", body)
+        Assert.Empty(Browser.Site.Sql("SELECT GUID FROM Phones WHERE GUID IN (@p0, @p1, '')", sid, B.Field("tbox_GUID")))
+    End Sub
+
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub LicensedPartsShowAndAreStoredOnlyWithTheLicence(licensed As Boolean)
+        Browser.Site.License(licensed, licensed, licensed, True)
+        Dim sid As String = NewScheme()
+        Dim body As String = B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page & "?sid=" & sid).Body
+        Assert.Equal(licensed, body.Contains("$cbox_isBrand"""))
+        Assert.Equal(licensed, body.Contains("$cbox_disablePoll"""))
+        Assert.Equal(licensed, Not body.Contains("id=""ctl00_cph_01_div_ACS"" class=""div_inputs"" style=""display:none;"""))
+
+        B.Post(Page, New Dictionary(Of String, String) From {
+            {"cbox_isBrand", "on"}, {"cbox_disablePoll", Nothing}, {"cbox_ACSActive", "on"}, {"tbox_ACSServer", "acs.gate"}, {"btn_save.x", "1"}, {"btn_save.y", "1"}})
+        Dim expected As String = licensed.ToString()
+        Assert.Equal({expected, expected, expected, If(licensed, "acs.gate", "")},
+                     {Stored(sid, "isBrand"), Stored(sid, "disablePoll"), Stored(sid, "ACSActive"), Stored(sid, "ACSServer")})
+    End Sub
 End Class
