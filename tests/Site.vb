@@ -1,10 +1,9 @@
-Imports System.Configuration
+Imports System.Data
 Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.Web
 Imports System.Web.Hosting
-Imports MySqlConnector
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -87,22 +86,9 @@ Public Class Host
         context.Application("Application_License") = lic
     End Sub
 
-    'runs SQL against the site's database, values as @p0, @p1, ...; returns the first column of each row
+    'runs SQL against the site's database through the site's own access, values as @p0, @p1, ...; returns the first column of each row
     Public Function Sql(text As String, ParamArray values() As Object) As List(Of String)
-        Using connection As New MySqlConnection(ConfigurationManager.ConnectionStrings("autoprov").ConnectionString),
-              command As New MySqlCommand(text, connection)
-            For i As Integer = 0 To values.Length - 1
-                command.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            connection.Open()
-            Dim rows As New List(Of String)
-            Using reader As MySqlDataReader = command.ExecuteReader()
-                While reader.Read()
-                    rows.Add(Convert.ToString(reader(0)))
-                End While
-            End Using
-            Return rows
-        End Using
+        Return HelpersAutoprov.v2.DB.Query(text, values).Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r(0))).ToList()
     End Function
 End Class
 
