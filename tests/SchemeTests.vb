@@ -139,6 +139,25 @@ Public Class SchemeTests
     End Sub
 
     <Fact>
+    Public Sub SavingAgainKeepsTheSavedBrandAndSetupTemplate()
+        Browser.Site.License(True, True, True, True)
+        B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page)
+        Dim sid As String = B.Field("tbox_GUID")
+        'a new scheme, then the stored scheme with another brand and template, each saved twice as the page shows it after the save
+        For Each chosen In {({"2", "7.0/300"}), ({"1", "5.1/200"})}
+            For Each template In {chosen(1), Nothing}
+                If template Is Nothing Then 'the page's script lists the templates of savedBrandID, savedSetupTemplate selected
+                    Assert.Equal(chosen(0), Regex.Matches(B.Last.Body, "savedBrandID=(\d+);").Cast(Of Match).Last().Groups(1).Value)
+                    template = Regex.Matches(B.Last.Body, "savedSetupTemplate='([^']*)';").Cast(Of Match).Last().Groups(1).Value
+                End If
+                Assert.Contains("The scheme has been saved.", B.Post(Page, New Dictionary(Of String, String) From {
+                    {"tbox_Description", "Kept " & sid}, {"dd_brandId", chosen(0)}, {"dd_setupTemplate", template}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body)
+                Assert.Equal(chosen(1), Stored(sid, "setupTemplate"))
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub InvalidSchemeShowsAllItsMessagesAndIsNotStored()
         Browser.Site.License(True, True, True, True)
         Dim other As String = NewScheme()

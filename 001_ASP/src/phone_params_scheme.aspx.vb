@@ -41,7 +41,7 @@ Partial Public Class editor_phone_params_scheme
         HelpersObnorelPublic.PageRights.HasPageRights(vars.agent, ePages.EDITOR_BUILDER_TABLES_PHONE_PARAMS_SCHEME, accessLevels.READ_ONLY, "You are not allowed to see this page!")
 
         'can be changed by master page
-        If Not IsPostBack Then tbox_GUID.Text = Request.QueryString("sid")
+        If Not IsPostBack Then tbox_GUID.Text = Request.QueryString("sid") Else tbox_GUID.Text = Request.Form(tbox_GUID.UniqueID)
         gScheme = AutoprovLibs.v2.Queries.Scheme.GetScheme(GUID:=tbox_GUID.Text)
 
         pLicense = Application.Item("Application_License")
@@ -299,7 +299,8 @@ Partial Public Class editor_phone_params_scheme
             script.AppendFormat(crlf & "  savedSetupTemplate='{0}';", gScheme.setupTemplate)
             script.Append(crlf & "        setSetupTemplates(savedBrandID, savedSetupTemplate)")
             script.Append(crlf & "});")
-            ScriptManager.RegisterClientScriptBlock(Page, Page.GetType(), "", script.ToString, True)
+            'keyed by the values, so that the values loaded again after a save are registered too
+            ScriptManager.RegisterClientScriptBlock(Page, Page.GetType(), gScheme.brandId & gScheme.setupTemplate, script.ToString, True)
 
         End If
         tbox_GUID.Text = gScheme.GUID
@@ -399,6 +400,8 @@ Partial Public Class editor_phone_params_scheme
         If _arrErr.Count = 0 Then
             'if all is OK, just show a message box
             HelpersObnorelPublic.Notification.DialogBox.ShowDialogBox(pt_savedOK, True, 3)
+            gScheme = AutoprovLibs.v2.Queries.Scheme.GetScheme(GUID:=schemeGUID)
+            LoadValues()
 
             'must update also the left side menus
             CType(Master.FindControl("hid_update"), HiddenField).Value = "1"
