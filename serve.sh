@@ -1,12 +1,14 @@
 #!/usr/bin/env bash
 # Builds the site, starts MariaDB with the schema loaded, fastcgi-mono-server4 and nginx: http://127.0.0.1:8080/
+# Needs the Debian packages that .ci/run installs.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build 001_ASP/src/App.vbproj && dotnet build 002_ASP/src/App.vbproj
 service mariadb start
-pkill -f fastcgi-mono-server4 || true
+if [ -f serve.pid ]; then kill "$(cat serve.pid)" 2>/dev/null || true; fi
 mysql -uroot < db/schema.sql
 nohup fastcgi-mono-server4 /applications=/:"$PWD/site" /socket=tcp:127.0.0.1:9000 > /tmp/fastcgi-mono.log 2>&1 &
+echo $! > serve.pid
 cat > /etc/nginx/sites-enabled/default <<CONF
 server {
     listen 127.0.0.1:8080;
