@@ -51,19 +51,12 @@ Public Class LicenseCalculationTests
     End Sub
 
     <Fact>
-    Public Sub EmptyEntryAsksForAChoice()
+    Public Sub CalculationStopsAtAnEmptyEntryOrAPairWithoutHistory()
         Browser.Site.License(True, True, True, True)
         Dim pair() As String = NewPair()
         B.SignIn(Browser.NewAgent(AgentType.ADMIN, "", AdminRights), Page)
         Assert.Contains("Select a customer first!", Calculate("", pair(1)))
         Assert.Contains("Select a profile first!", Calculate(pair(0), ""))
-    End Sub
-
-    <Fact>
-    Public Sub PairWithoutHistoryHasNoData()
-        Browser.Site.License(True, True, True, True)
-        Dim pair() As String = NewPair()
-        B.SignIn(Browser.NewAgent(AgentType.ADMIN, "", AdminRights), Page)
         Assert.Contains("No data found for this customer/profile combination!", Calculate(pair(0), pair(1)))
     End Sub
 
