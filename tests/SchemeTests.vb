@@ -158,6 +158,26 @@ Public Class SchemeTests
     End Sub
 
     <Fact>
+    Public Sub RefusedSaveKeepsThePostedBrandAndSetupTemplate()
+        Browser.Site.License(True, True, True, True)
+        B.SignIn(Browser.NewAgent(AgentType.EDITOR, ReadRight, ""), Page)
+        Dim description As String = "Refused " & B.Field("tbox_GUID")
+        'a new scheme refused for its empty description, then the stored scheme refused for its max licences, each with another brand and template
+        For Each posted In {({"2", "7.0/300", "", ""}), ({"1", "5.0/100", description, "x"})}
+            Dim refused As String = B.Post(Page, New Dictionary(Of String, String) From {
+                {"tbox_Description", posted(2)}, {"dd_brandId", posted(0)}, {"dd_setupTemplate", posted(1)}, {"tbox_maxLicences", posted(3)}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body
+            Assert.DoesNotContain("The scheme has been saved.", refused)
+            Assert.Equal({posted(2), posted(0)}, {B.Field("tbox_Description"), B.Field("dd_brandId")})
+            'the page's script lists the templates of the last savedBrandID, its last savedSetupTemplate selected
+            Assert.Equal(posted(0), Regex.Matches(refused, "savedBrandID=(\d+);").Cast(Of Match).Last().Groups(1).Value)
+            Dim template As String = Regex.Matches(refused, "savedSetupTemplate='([^']*)';").Cast(Of Match).Last().Groups(1).Value
+            Assert.Contains("The scheme has been saved.", B.Post(Page, New Dictionary(Of String, String) From {
+                {"tbox_Description", description}, {"dd_setupTemplate", template}, {"tbox_maxLicences", "5"}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body)
+            Assert.Equal({posted(0), posted(1)}, {Stored(B.Field("tbox_GUID"), "brandId"), Stored(B.Field("tbox_GUID"), "setupTemplate")})
+        Next
+    End Sub
+
+    <Fact>
     Public Sub InvalidSchemeShowsAllItsMessagesAndIsNotStored()
         Browser.Site.License(True, True, True, True)
         Dim other As String = NewScheme()

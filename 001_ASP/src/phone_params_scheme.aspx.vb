@@ -287,22 +287,7 @@ Partial Public Class editor_phone_params_scheme
 
         End If
 
-        If gScheme.HasAlternativeSetupTemplate Then
-            dd_setupTemplate.Visible = False
-            val_altSetupTemplate.Text = String.Format("<span style='color:red'>ALT.Template</span> ""{0}""", gScheme.AlternativeSetupTemplate)
-        Else
-            val_altSetupTemplate.Visible = False
-            Dim script As New StringBuilder
-            Dim crlf As String = Environment.NewLine
-            script.Append(crlf & "$(function(){")
-            script.AppendFormat(crlf & "  savedBrandID={0};", gScheme.brandId)
-            script.AppendFormat(crlf & "  savedSetupTemplate='{0}';", gScheme.setupTemplate)
-            script.Append(crlf & "        setSetupTemplates(savedBrandID, savedSetupTemplate)")
-            script.Append(crlf & "});")
-            'keyed by the values, so that the values loaded again after a save are registered too
-            ScriptManager.RegisterClientScriptBlock(Page, Page.GetType(), gScheme.brandId & gScheme.setupTemplate, script.ToString, True)
-
-        End If
+        LoadSetupTemplate()
         tbox_GUID.Text = gScheme.GUID
         tbox_Description.Text = gScheme.Description
         cbox_active.Checked = gScheme.active
@@ -323,6 +308,24 @@ Partial Public Class editor_phone_params_scheme
         cbox_forceAuthUsername.Checked = gScheme.forceAuthUsername
         cbox_forcePassword.Checked = gScheme.forcePassword
 
+    End Sub
+    Private Sub LoadSetupTemplate()
+        If gScheme.HasAlternativeSetupTemplate Then
+            dd_setupTemplate.Visible = False
+            val_altSetupTemplate.Text = String.Format("<span style='color:red'>ALT.Template</span> ""{0}""", gScheme.AlternativeSetupTemplate)
+        Else
+            val_altSetupTemplate.Visible = False
+            Dim script As New StringBuilder
+            Dim crlf As String = Environment.NewLine
+            script.Append(crlf & "$(function(){")
+            script.AppendFormat(crlf & "  savedBrandID={0};", gScheme.brandId)
+            script.AppendFormat(crlf & "  savedSetupTemplate='{0}';", gScheme.setupTemplate)
+            script.Append(crlf & "        setSetupTemplates(savedBrandID, savedSetupTemplate)")
+            script.Append(crlf & "});")
+            'keyed by the values, so that the values loaded again or posted in a save are registered too
+            ScriptManager.RegisterClientScriptBlock(Page, Page.GetType(), gScheme.brandId & gScheme.setupTemplate, script.ToString, True)
+
+        End If
     End Sub
     Private Sub btn_save_Click(sender As Object, e As System.Web.UI.ImageClickEventArgs) Handles btn_save.Click
         Dim _arrErr As New ArrayList
@@ -406,6 +409,10 @@ Partial Public Class editor_phone_params_scheme
             'must update also the left side menus
             CType(Master.FindControl("hid_update"), HiddenField).Value = "1"
         Else
+            'the setup template list shows the posted brand's templates with the posted one, as the other fields show what was posted
+            gScheme.brandId = brand_id
+            gScheme.setupTemplate = setup_template
+            LoadSetupTemplate()
             HelpersObnorelPublic.Notification.DialogBox.ShowDialogBox( _
              HelpersObnorelPublic.Common.ArrayToString(_arrErr, "<br>"), False, 3)
         End If
