@@ -22,6 +22,11 @@ Public Class SchemeTests
         Return Regex.Match(body, "<input[^>]*\$tbox_maxLicences""[^>]*>").Value
     End Function
 
+    'the value of a variable that the page's last script block sets: the one the page's script goes by
+    Private Shared Function LastScriptValue(body As String, pattern As String) As String
+        Return Regex.Matches(body, pattern).Cast(Of Match).Last().Groups(1).Value
+    End Function
+
     <Fact>
     Public Sub StoredSchemeOpensForASignedInAgentOnly()
         Browser.Site.License(True, True, True, True)
@@ -147,8 +152,8 @@ Public Class SchemeTests
         For Each chosen In {({"2", "7.0/300"}), ({"1", "5.1/200"})}
             For Each template In {chosen(1), Nothing}
                 If template Is Nothing Then 'the page's script lists the templates of savedBrandID, savedSetupTemplate selected
-                    Assert.Equal(chosen(0), Regex.Matches(B.Last.Body, "savedBrandID=(\d+);").Cast(Of Match).Last().Groups(1).Value)
-                    template = Regex.Matches(B.Last.Body, "savedSetupTemplate='([^']*)';").Cast(Of Match).Last().Groups(1).Value
+                    Assert.Equal(chosen(0), LastScriptValue(B.Last.Body, "savedBrandID=(\d+);"))
+                    template = LastScriptValue(B.Last.Body, "savedSetupTemplate='([^']*)';")
                 End If
                 Assert.Contains("The scheme has been saved.", B.Post(Page, New Dictionary(Of String, String) From {
                     {"tbox_Description", "Kept " & sid}, {"dd_brandId", chosen(0)}, {"dd_setupTemplate", template}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body)
@@ -169,8 +174,8 @@ Public Class SchemeTests
             Assert.DoesNotContain("The scheme has been saved.", refused)
             Assert.Equal({posted(2), posted(0)}, {B.Field("tbox_Description"), B.Field("dd_brandId")})
             'the page's script lists the templates of the last savedBrandID, its last savedSetupTemplate selected
-            Assert.Equal(posted(0), Regex.Matches(refused, "savedBrandID=(\d+);").Cast(Of Match).Last().Groups(1).Value)
-            Dim template As String = Regex.Matches(refused, "savedSetupTemplate='([^']*)';").Cast(Of Match).Last().Groups(1).Value
+            Assert.Equal(posted(0), LastScriptValue(refused, "savedBrandID=(\d+);"))
+            Dim template As String = LastScriptValue(refused, "savedSetupTemplate='([^']*)';")
             Assert.Contains("The scheme has been saved.", B.Post(Page, New Dictionary(Of String, String) From {
                 {"tbox_Description", description}, {"dd_setupTemplate", template}, {"tbox_maxLicences", "5"}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body)
             Assert.Equal({posted(0), posted(1)}, {Stored(B.Field("tbox_GUID"), "brandId"), Stored(B.Field("tbox_GUID"), "setupTemplate")})
