@@ -116,7 +116,7 @@ Public Class SchemeTests
         B.SignIn(agent, Page)
         Dim sid As String = B.Field("tbox_GUID")
         Dim reply As Reply = B.Post(Page, New Dictionary(Of String, String) From {
-            {"tbox_Description", "Saved " & sid}, {"cbox_active", Nothing}, {"dd_brandId", "2"}, {"dd_setupTemplate", "2.0/7"},
+            {"tbox_Description", "Saved " & sid}, {"cbox_active", Nothing}, {"dd_brandId", "2"}, {"dd_setupTemplate", "Anna's 2.0/7"},
             {"cbox_disablePoll", Nothing}, {"dd_pollTimer", "120"}, {"cbox_priorPoll", "on"}, {"dd_pollIndex", "1"}, {"rDate_validUntil", "07.08.2027"},
             {"dd_fetchUrlSequence", "1"}, {"cbox_ACSActive", "on"}, {"tbox_ACSServer", "acs.saved"}, {"cbox_forcePassword", "on"},
             {"btn_save.x", "1"}, {"btn_save.y", "1"}})
@@ -130,7 +130,7 @@ Public Class SchemeTests
         Assert.Equal("Saved " & sid, B.Field("tbox_Description"))
         Assert.Null(B.Field("cbox_active"))
         Assert.Equal("2", B.Field("dd_brandId"))
-        Assert.Contains("savedSetupTemplate='2.0/7';", B.Last.Body)
+        Assert.Contains("savedSetupTemplate='Anna\u0027s 2.0/7';", B.Last.Body)
         Assert.Null(B.Field("cbox_disablePoll"))
         Assert.Equal("120", B.Field("dd_pollTimer"))
         Assert.Equal("on", B.Field("cbox_priorPoll"))

@@ -319,7 +319,7 @@ Partial Public Class editor_phone_params_scheme
             Dim crlf As String = Environment.NewLine
             script.Append(crlf & "$(function(){")
             script.AppendFormat(crlf & "  savedBrandID={0};", gScheme.brandId)
-            script.AppendFormat(crlf & "  savedSetupTemplate='{0}';", gScheme.setupTemplate)
+            script.AppendFormat(crlf & "  savedSetupTemplate='{0}';", HttpUtility.JavaScriptStringEncode(gScheme.setupTemplate))
             script.Append(crlf & "        setSetupTemplates(savedBrandID, savedSetupTemplate)")
             script.Append(crlf & "});")
             'keyed by the values, so that the values loaded again or posted in a save are registered too
