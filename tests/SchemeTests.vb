@@ -141,6 +141,10 @@ Public Class SchemeTests
         Assert.Equal("on", B.Field("cbox_ACSActive"))
         Assert.Equal("acs.saved", B.Field("tbox_ACSServer"))
         Assert.Equal({Nothing, Nothing, Nothing, "on"}, {B.Field("cbox_forceDisplayName"), B.Field("cbox_forceUsername"), B.Field("cbox_forceAuthUsername"), B.Field("cbox_forcePassword")})
+
+        'the reseller's max licences box is read-only, so a value posted in it is not stored
+        Assert.Contains("The scheme has been saved.", B.Post(Page, New Dictionary(Of String, String) From {{"tbox_maxLicences", "9"}, {"btn_save.x", "1"}, {"btn_save.y", "1"}}).Body)
+        Assert.Equal("0", Stored(sid, "maxLicences"))
     End Sub
 
     <Fact>

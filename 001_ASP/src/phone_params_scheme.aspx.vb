@@ -348,6 +348,8 @@ Partial Public Class editor_phone_params_scheme
         If Request.Form(tbox_maxLicences.UniqueID) <> "" AndAlso Not Integer.TryParse(Request.Form(tbox_maxLicences.UniqueID), maxLicences) Then _
            _arrErr.Add(pa_invalidmMaxLicences)
         maxLicences = Math.Max(0, maxLicences)
+        'a reseller can't edit the max licences, so the stored value stays
+        If vars.agent.AgentType >= HelpersObnorelPublic.Enums.AgentType.RESELLER Then maxLicences = gScheme.maxLicences
         Dim disablePoll As Integer = 0
         'maybe disablePoll was not in the form, if user has not license for disablePoll 
         If pLicense.allowDisablePolling Then
