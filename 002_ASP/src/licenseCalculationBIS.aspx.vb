@@ -105,20 +105,20 @@ Public Class editor_licensing_licenseCalculationBIS
             Exit Sub
         End If
 
-        ' First check last calculated month.
+        ' First find the first request.
         Dim _whereSpecific As String = String.Format("CustomerGUID='{0}' AND SchemeGUID='{1}' ORDER BY CreatedDate ASC LIMIT 1", _customerGUID, _schemeGUID)
         ' The ascending order with LIMIT 1 picks the earliest CreatedDate, so the walk starts at
         ' the first request.
-        Dim _latestCalculatedMoth As Date = SQL2.SELECT_SCALAR_FROM_TABLE(DBTables.requestHistory, "CreatedDate", _whereSpecific, GetType(Date))
-        Dim _currentMonth As Date
+        Dim _firstRequestDate As Date = SQL2.SELECT_SCALAR_FROM_TABLE(DBTables.requestHistory, "CreatedDate", _whereSpecific, GetType(Date))
+        Dim _endOfLastMonth As Date
 
         ' This is the last second of the previous month: any day in month 3 gives 23:59:59 on the
         ' last day of month 2. The current month is therefore never visited.
-        _currentMonth = New Date(Today.Year, Today.Month, 1).AddSeconds(-1)
+        _endOfLastMonth = New Date(Today.Year, Today.Month, 1).AddSeconds(-1)
         Dim _selectedCustomer As RadComboBoxItem = cmb_customers.SelectedItem
-        Dim _selectedSchedme As RadComboBoxItem = cmb_schemes.SelectedItem
+        Dim _selectedScheme As RadComboBoxItem = cmb_schemes.SelectedItem
         ' A year of 1899 is treated as "no request row found".
-        If _latestCalculatedMoth.Year = 1899 Then
+        If _firstRequestDate.Year = 1899 Then
             Notification.DialogBox.ShowDialogBox("No data found for this customer/profile combination!", False, 5)
             Exit Sub
         End If
@@ -133,27 +133,18 @@ Public Class editor_licensing_licenseCalculationBIS
         Dim _lst As List(Of CalculationHardCopy) = Data.DataTableToList(Of CalculationHardCopy)(_dt)
         Dim _packages As List(Of AutoprovLibs.v2.Structures.LicensePricing) = Queries2.Licensing.GetLicensePricing(_schemeGUID)
 
-        Dim _do As Date = _latestCalculatedMoth ' Always start from the beginning, regardless status
-        While _do < _currentMonth
+        Dim _month As Date = _firstRequestDate ' Always start from the beginning, regardless status
+        While _month < _endOfLastMonth
 
-            Dim _calcGuid As String = ""
             ' Matching uses only year and month. Find returns the first match, so with duplicates
             ' only the earliest in list order is used.
-            Dim _hardcopy As CalculationHardCopy = _lst.Find(Function(x) x.CalculationMonth.Year = _do.Year And x.CalculationMonth.Month = _do.Month)
-            If _hardcopy Is Nothing Then
-            Else
-                _calcGuid = _hardcopy.GUID
-            End If
-            div_results.Controls.Add(New LiteralControl(String.Format("<div>{0:MM.yyyy}: {1}</div>", _do,
+            Dim _hardcopy As CalculationHardCopy = _lst.Find(Function(x) x.CalculationMonth.Year = _month.Year And x.CalculationMonth.Month = _month.Month)
+            div_results.Controls.Add(New LiteralControl(String.Format("<div>{0:MM.yyyy}: {1}</div>", _month,
                 If(_hardcopy Is Nothing, "no copy stored", String.Format("copy {0} ({1} bytes)", _hardcopy.GUID, _hardcopy.DataLength)))))
-
-            ' As we could not locate a calculated hardcopy in the eventuality does not require processing. 
-            If _calcGuid > "" Then
-            End If
 
             ' AddMonths clamps the day, e.g. 31 becomes 30 or 28 and stays there. The match above
             ' ignores the day, so no month is skipped.
-            _do = _do.AddMonths(1)
+            _month = _month.AddMonths(1)
         End While
     End Sub
 End Class
