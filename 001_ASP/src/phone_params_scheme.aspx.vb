@@ -14,11 +14,11 @@ Partial Public Class editor_phone_params_scheme
     Private gScheme As AutoprovLibs.v2.Structures.DB.Scheme
     Private pEnableACSProvisioning As Boolean
 
-    'Lables
+    'Labels
     Private pa_emptySchemeGUID As String
     Private pa_emptyPhoneID As String
     Private pa_emptyDescription As String
-    Private pa_invalidmMaxLicences As String
+    Private pa_invalidMaxLicences As String
     Private pa_existingDescription As String
     Private pa_existingPhoneId As String
     'text
@@ -110,7 +110,7 @@ Partial Public Class editor_phone_params_scheme
         pa_emptySchemeGUID = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 21, False)
         pa_emptyPhoneID = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 22, False)
         pa_emptyDescription = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 23, False)
-        pa_invalidmMaxLicences = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 24, False)
+        pa_invalidMaxLicences = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 24, False)
         pa_existingDescription = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 25, False)
         pa_existingPhoneId = HelpersObnorelPublic.Resources.GetString(rm, resourceFile, defaultString, 26, False)
     End Sub
@@ -346,7 +346,7 @@ Partial Public Class editor_phone_params_scheme
         Dim pollTimer As Integer = CInt(Request.Form(dd_pollTimer.UniqueID))
         Dim maxLicences As Integer = 0
         If Request.Form(tbox_maxLicences.UniqueID) <> "" AndAlso Not Integer.TryParse(Request.Form(tbox_maxLicences.UniqueID), maxLicences) Then _
-           _arrErr.Add(pa_invalidmMaxLicences)
+           _arrErr.Add(pa_invalidMaxLicences)
         maxLicences = Math.Max(0, maxLicences)
         'a reseller can't edit the max licences, so the stored value stays
         If vars.agent.AgentType >= HelpersObnorelPublic.Enums.AgentType.RESELLER Then maxLicences = gScheme.maxLicences
@@ -423,8 +423,8 @@ Partial Public Class editor_phone_params_scheme
 
     'PAGE PROCEDURES
     Private Shared Function IsDefaultPoll(ByVal x As HelpersObnorelPublic.Structures.Enumm) As Boolean
-        'PollReboot must not show up in the list 2 == PollReboot
-        Return Not (x.Value = 2)
+        'PollReboot must not show up in the list
+        Return x.Value <> AutoprovConsts.Polls.PollReboot
     End Function
 
     Private Shared Function IsEnabledBrand(ByVal x As HelpersAutoprov.XLicense.LicBrand) As Boolean
