@@ -3,7 +3,7 @@
 # Needs the Debian packages that .ci/run installs.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build 001_ASP/src/App.vbproj && dotnet build 002_ASP/src/App.vbproj
+dotnet build src/editor/phone_params/App.vbproj && dotnet build src/editor/licensing/App.vbproj
 service mariadb start
 if [ -f serve.pid ]; then kill "$(cat serve.pid)" 2>/dev/null || true; fi
 mysql -uroot < db/schema.sql
